@@ -607,11 +607,11 @@ Public Class frmMain
     End Sub
 
     Private Sub timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
-        If Environment.OSVersion.Version.Major > 4 Then
+        If Environment.OSVersion.Platform = PlatformID.Win32NT AndAlso Environment.OSVersion.Version.Major > 4 Then
             ' Every 10 seconds (timer interval 10000) the working set is capped at 1024*1024*10 =
-            ' 10,485,760 bytes. Version major 4 and below stops the timer instead.
+            ' 10,485,760 bytes. Windows NT 4 and below, and any other system, stop the timer instead.
             Process.GetCurrentProcess.MaxWorkingSet = New System.IntPtr(CInt(1024 * 1024 * 10))
-        Else 'Windows 98, NT 4 or Me
+        Else 'Windows 98, NT 4, Me or a system other than Windows
             timer.Stop()
         End If
     End Sub
