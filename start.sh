@@ -9,4 +9,4 @@ if [ -z "${DISPLAY:-}" ]; then
 fi
 pgrep -x trayer >/dev/null || { trayer >/dev/null 2>&1 & sleep 1; }
 export MONO_IOMAP=all LD_LIBRARY_PATH="$PWD${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
-exec mono PCSD2005.exe "$@"
+exec ./PCSD2005 PCSD2005.exe "$@"

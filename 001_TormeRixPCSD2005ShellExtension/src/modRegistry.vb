@@ -71,6 +71,9 @@ Friend Module modRegistry
 			' only after SetValue has completed.
 			Return False
 		Finally
+			' Closing saves the key at once and lets the next read see what another process
+			' wrote.
+			If Not regKey Is Nothing Then regKey.Close()
 			regKey = Nothing
 			reg = Nothing
 		End Try
@@ -94,6 +97,7 @@ Friend Module modRegistry
 		Catch
 			Return ""
 		Finally
+			If Not regKey Is Nothing Then regKey.Close()
 			regKey = Nothing
 			reg = Nothing
 		End Try
@@ -114,6 +118,7 @@ Friend Module modRegistry
 		Catch
 			Return False
 		Finally
+			If Not regKey Is Nothing Then regKey.Close()
 			regKey = Nothing
 			reg = Nothing
 		End Try
@@ -129,6 +134,7 @@ Friend Module modRegistry
 		Catch
 			Return ""
 		Finally
+			If Not regKey Is Nothing Then regKey.Close()
 			regKey = Nothing
 			reg = Nothing
 		End Try
@@ -146,6 +152,7 @@ Friend Module modRegistry
 		Catch
 			Return False
 		Finally
+			If Not regKey Is Nothing Then regKey.Close()
 			regKey = Nothing
 			reg = Nothing
 		End Try
@@ -160,6 +167,7 @@ Friend Module modRegistry
 		Catch
 			Return False
 		Finally
+			If Not regKey Is Nothing Then regKey.Close()
 			regKey = Nothing
 			reg = Nothing
 		End Try
@@ -199,6 +207,7 @@ Friend Module modRegistry
 		Catch
 			Return ""
 		Finally
+			If Not regKey Is Nothing Then regKey.Close()
 			regKey = Nothing
 			reg = Nothing
 		End Try

@@ -11,6 +11,7 @@ Module modAPI
     ''' </summary>
     Declare Function RegisterHotKey Lib "user32" (ByVal hwnd As IntPtr, ByVal Id As Integer, <MarshalAs(UnmanagedType.U4)> ByVal fsModifiers As Integer, <MarshalAs(UnmanagedType.U4)> ByVal vkey As Integer) As Boolean
     Declare Function UnregisterHotKey Lib "user32" (ByVal hwnd As IntPtr, ByVal Id As Integer) As Boolean
+    Declare Function PostMessage Lib "user32" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As Boolean
 
     <DllImport("kernel32", EntryPoint:="GlobalAddAtom", SetLastError:=True)> _
     Public Function GlobalAddAtom(ByVal lpString As System.Text.StringBuilder) As Int32
