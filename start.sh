@@ -8,5 +8,5 @@ if [ -z "${DISPLAY:-}" ]; then
 	[ -e /tmp/.X99-lock ] || { Xvfb :99 -screen 0 1280x800x24 >/dev/null 2>&1 & sleep 1; }
 fi
 pgrep -x trayer >/dev/null || { trayer >/dev/null 2>&1 & sleep 1; }
-export MONO_IOMAP=all LD_LIBRARY_PATH="$PWD${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
+export MONO_IOMAP=all MONO_ENV_OPTIONS=--profile=xdgopen LD_LIBRARY_PATH="$PWD${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
 exec ./PCSD2005 PCSD2005.exe "$@"
