@@ -10,6 +10,10 @@ Imports System.Threading
 
 Public Class frmMain
 
+    ' Set once ExitApp ends the program. Mono's Application.Exit raises Closing again, which
+    ' must not start a second exit.
+    Private exiting As Boolean
+
 #Region "Paint Routine"
     Private Sub picBanner_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles picBanner.Paint 'Dock a panel in the form to the top 
         e.Graphics.SmoothingMode = SmoothingMode.AntiAlias
@@ -128,6 +132,7 @@ Public Class frmMain
                     SaveSettings(Me)
 
                     'Exit application
+                    exiting = True
                     Application.Exit()
                     ' Kill ends the process even if other forms or threads are still running. That
                     ' is why the tray icon is hidden and settings are saved before it.
@@ -145,6 +150,7 @@ Public Class frmMain
                 SaveSettings(Me)
 
                 'Exit application
+                exiting = True
                 Application.Exit()
                 Application.ExitThread()
                 Process.GetCurrentProcess().Kill()
@@ -155,6 +161,7 @@ Public Class frmMain
     End Sub
 
     Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        If exiting Then Exit Sub
         Dim callingStack As StackTrace = New StackTrace(True)
         Dim StackFr As StackFrame
         Dim StackMeth As String
