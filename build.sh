@@ -5,10 +5,10 @@ set -euo pipefail
 cd "$(dirname "$0")"
 out="$PWD/out"
 for part in 001_TormeRixPCSD2005ShellExtension 002_TormeRixPCSpeedDialer2005 003_TormeRixPCSD2005CustomActions; do
-	dotnet build -nologo -v q -clp:ErrorsOnly -o "$out" "$part"/src/*.vbproj
+	dotnet build -nologo -v q "-clp:ErrorsOnly;NoSummary" -o "$out" "$part"/src/*.vbproj
 done
 make -s -C stubs OUT="$out"
-dotnet build -nologo -v q -clp:ErrorsOnly -o tests/bin/out tests/PCSD2005.Tests.vbproj
+dotnet build -nologo -v q "-clp:ErrorsOnly;NoSummary" -o tests/bin/out tests/PCSD2005.Tests.vbproj
 cp "$out"/lib*.so tests/bin/out/
 
 # The tests get a registry of their own (Mono keeps HKCU under $HOME/.mono, HKLM under
