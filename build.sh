@@ -9,7 +9,7 @@ for part in 001_TormeRixPCSD2005ShellExtension 002_TormeRixPCSpeedDialer2005 003
 done
 make -s -C stubs OUT="$out"
 dotnet build -nologo -v q "-clp:ErrorsOnly;NoSummary" -o tests/bin/out tests/PCSD2005.Tests.vbproj
-cp "$out"/lib*.so tests/bin/out/
+cp "$out"/lib*.so "$out"/PCSD2005 tests/bin/out/
 
 # The tests get a registry of their own (Mono keeps HKCU under $HOME/.mono, HKLM under
 # MONO_REGISTRY_PATH) and an X display of their own, for the hotkeys they grab.
