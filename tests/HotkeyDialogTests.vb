@@ -59,14 +59,13 @@ Public Class HotkeyDialogTests
             Assert.Equal({"A hotkey with the name 'Two' already exists. Please choose another name."}, PressOK(dialog, "Two", "/tmp", 3, Keys.E))
             Assert.Equal({"Your chosen hotkey could not be registered. Please try again."}, PressOK(dialog, "Uno", "/tmp", 3, Keys.D))
             ' The old keys were registered again.
-            Assert.False(modAPI.RegisterHotKey(form.Handle, 1, 3, 67))
+            Assert.False(KeysAreFree(3, Keys.C))
 
             Assert.Empty(PressOK(dialog, "Uno", "/usr", 3, Keys.E))
             Assert.Equal("", modRegistry.ReadUserRegValue(HotkeysKey, "One"))
             Assert.Equal("Uno|/usr||" & info(3) & "|3|69|2", modRegistry.ReadUserRegValue(HotkeysKey, "Uno"))
             Assert.Equal("Uno", form.lvwHotKeys.Items(0).Text)
-            Assert.True(modAPI.RegisterHotKey(form.Handle, 1, 3, 67))
-            modAPI.UnregisterHotKey(form.Handle, 1)
+            Assert.True(KeysAreFree(3, Keys.C))
         Finally
             StopMain()
         End Try
@@ -85,8 +84,7 @@ Public Class HotkeyDialogTests
             Answering(DialogResult.Yes, Sub() form.GetType().GetMethod("lvwHotKeys_KeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, New Object() {form.lvwHotKeys, New KeyEventArgs(Keys.Delete)}))
             Assert.Equal(0, form.lvwHotKeys.Items.Count)
             Assert.Equal("", modRegistry.ReadUserRegValue(HotkeysKey, "Gone"))
-            Assert.True(modAPI.RegisterHotKey(form.Handle, 1, 3, 70))
-            modAPI.UnregisterHotKey(form.Handle, 1)
+            Assert.True(KeysAreFree(3, Keys.F))
         Finally
             StopMain()
         End Try

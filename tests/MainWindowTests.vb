@@ -16,7 +16,7 @@ Public Class MainWindowTests
             ' Each record now carries its hotkey id, and its keys are taken.
             Dim id As Integer = CInt(modRegistry.ReadUserRegValue(HotkeysKey, "Temp").Split("|"c)(3))
             Assert.InRange(id, &HC000, &HFFFF)
-            Assert.False(modAPI.RegisterHotKey(form.Handle, 1, 6, 84))
+            Assert.False(KeysAreFree(6, Keys.T))
         Finally
             StopMain()
         End Try

@@ -34,6 +34,13 @@ Friend Module Program
         mainForm.Dispose()
     End Sub
 
+    ''' <summary>Whether the keys can be registered now; they are released again.</summary>
+    Friend Function KeysAreFree(ByVal modifiers As Integer, ByVal key As Keys) As Boolean
+        If Not modAPI.RegisterHotKey(mainForm.Handle, 1, modifiers, key) Then Return False
+        modAPI.UnregisterHotKey(mainForm.Handle, 1)
+        Return True
+    End Function
+
     ''' <summary>Runs action, answering each message box it shows; returns their texts.</summary>
     Friend Function Answering(ByVal answer As DialogResult, ByVal action As Action) As List(Of String)
         Dim texts As New List(Of String)
