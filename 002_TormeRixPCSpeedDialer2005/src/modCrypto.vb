@@ -3,9 +3,10 @@ Imports System.IO
 Imports System.Security.Cryptography
 
 ''' <summary>
-''' Hash and cipher helpers for text and files. Every string input is turned into bytes with ASCII,
-''' so any character above 127 becomes "?", and texts that differ only in such characters hash and
-''' encrypt alike.
+''' Hash and cipher helpers for text and files. The hashes and Rijndael encryption turn text into
+''' bytes with ASCII, so any character above 127 becomes "?", and texts that differ only in such
+''' characters hash and encrypt alike. The other ciphers, and every decryption, use UTF-8, which
+''' gives the same bytes for ASCII text and keeps all other characters.
 ''' </summary>
 Module modCrypto
 
@@ -178,7 +179,7 @@ Module modCrypto
         Dim objMemStream As New IO.MemoryStream
         objMemStream.SetLength(0)
         Dim objStream As CryptoStream = New CryptoStream(objMemStream, TDES.CreateEncryptor(), CryptoStreamMode.Write)
-        objStream.Write(Encoding.ASCII.GetBytes(Value), 0, Encoding.ASCII.GetBytes(Value).Length)
+        objStream.Write(Encoding.UTF8.GetBytes(Value), 0, Encoding.UTF8.GetBytes(Value).Length)
         ' FlushFinalBlock writes the padded last block. Reading the memory stream before this call
         ' would miss it.
         objStream.FlushFinalBlock()
@@ -218,14 +219,14 @@ Module modCrypto
         TDES.Key = objKey
         TDES.IV = objIV
         ' Zeros padding carries no check value, so a wrong password yields meaningless text rather
-        ' than an error. The zero bytes added on encryption stay in the result as NUL characters.
+        ' than an error. The zero bytes added on encryption are trimmed from the result.
         TDES.Padding = PaddingMode.Zeros
         Dim objMemStream As New IO.MemoryStream
         objMemStream.SetLength(0)
         Dim objStream As CryptoStream = New CryptoStream(objMemStream, TDES.CreateDecryptor(), CryptoStreamMode.Write)
         objStream.Write(Convert.FromBase64String(Value), 0, Convert.FromBase64String(Value).Length)
         objStream.FlushFinalBlock()
-        Dim DecryptedRijndael As String = Encoding.ASCII.GetString(objMemStream.ToArray)
+        Dim DecryptedRijndael As String = Encoding.UTF8.GetString(objMemStream.ToArray).TrimEnd(Chr(0))
         objMemStream.Close()
         objStream.Clear()
         objMemStream = Nothing
@@ -263,7 +264,7 @@ Module modCrypto
         Dim objMemStream As New IO.MemoryStream
         objMemStream.SetLength(0)
         Dim objStream As CryptoStream = New CryptoStream(objMemStream, TDES.CreateEncryptor(), CryptoStreamMode.Write)
-        objStream.Write(Encoding.ASCII.GetBytes(Value), 0, Encoding.ASCII.GetBytes(Value).Length)
+        objStream.Write(Encoding.UTF8.GetBytes(Value), 0, Encoding.UTF8.GetBytes(Value).Length)
         objStream.FlushFinalBlock()
         Dim EncryptedRijndael As String = Convert.ToBase64String(objMemStream.ToArray)
         objMemStream.Close()
@@ -305,7 +306,7 @@ Module modCrypto
         Dim objStream As CryptoStream = New CryptoStream(objMemStream, TDES.CreateDecryptor(), CryptoStreamMode.Write)
         objStream.Write(Convert.FromBase64String(Value), 0, Convert.FromBase64String(Value).Length)
         objStream.FlushFinalBlock()
-        Dim DecryptedRijndael As String = Encoding.ASCII.GetString(objMemStream.ToArray)
+        Dim DecryptedRijndael As String = Encoding.UTF8.GetString(objMemStream.ToArray).TrimEnd(Chr(0))
         objMemStream.Close()
         objStream.Clear()
         objMemStream = Nothing
@@ -343,7 +344,7 @@ Module modCrypto
         Dim objMemStream As New IO.MemoryStream
         objMemStream.SetLength(0)
         Dim objStream As CryptoStream = New CryptoStream(objMemStream, RC2.CreateEncryptor(), CryptoStreamMode.Write)
-        objStream.Write(Encoding.ASCII.GetBytes(Value), 0, Encoding.ASCII.GetBytes(Value).Length)
+        objStream.Write(Encoding.UTF8.GetBytes(Value), 0, Encoding.UTF8.GetBytes(Value).Length)
         objStream.FlushFinalBlock()
         Dim EncryptedRijndael As String = Convert.ToBase64String(objMemStream.ToArray)
         objMemStream.Close()
@@ -385,7 +386,7 @@ Module modCrypto
         Dim objStream As CryptoStream = New CryptoStream(objMemStream, RC2.CreateDecryptor(), CryptoStreamMode.Write)
         objStream.Write(Convert.FromBase64String(Value), 0, Convert.FromBase64String(Value).Length)
         objStream.FlushFinalBlock()
-        Dim DecryptedRijndael As String = Encoding.ASCII.GetString(objMemStream.ToArray)
+        Dim DecryptedRijndael As String = Encoding.UTF8.GetString(objMemStream.ToArray).TrimEnd(Chr(0))
         objMemStream.Close()
         objStream.Clear()
         objMemStream = Nothing
@@ -466,7 +467,7 @@ Module modCrypto
         Dim objStream As CryptoStream = New CryptoStream(objMemStream, Rijndael.CreateDecryptor(), CryptoStreamMode.Write)
         objStream.Write(Convert.FromBase64String(Value), 0, Convert.FromBase64String(Value).Length)
         objStream.FlushFinalBlock()
-        Dim DecryptedRijndael As String = Encoding.ASCII.GetString(objMemStream.ToArray)
+        Dim DecryptedRijndael As String = Encoding.UTF8.GetString(objMemStream.ToArray).TrimEnd(Chr(0))
         objMemStream.Close()
         objStream.Clear()
         objMemStream = Nothing

@@ -3,9 +3,10 @@ Imports System.Security
 Imports System.Security.Cryptography
 
 ''' <summary>
-''' Every string input is converted with Encoding.ASCII, so characters outside ASCII become '?'
-''' first. Two inputs differing only in such characters give the same result. A Nothing input
-''' throws ArgumentNullException.
+''' The hashes convert every string input with Encoding.ASCII, so characters outside ASCII become
+''' '?' first, and two inputs differing only in such characters give the same result. The ciphers
+''' use UTF-8, which gives the same bytes for ASCII text and keeps all other characters. A Nothing
+''' input throws ArgumentNullException.
 ''' </summary>
 Friend Module modCrypto
 
@@ -216,7 +217,7 @@ Friend Module modCrypto
         Dim cs As CryptoStream
         ms.SetLength(0)
         cs = New CryptoStream(ms, TripleDES.CreateEncryptor, CryptoStreamMode.Write)
-        cs.Write(Encoding.ASCII.GetBytes(Value), 0, Encoding.ASCII.GetBytes(Value).Length)
+        cs.Write(Encoding.UTF8.GetBytes(Value), 0, Encoding.UTF8.GetBytes(Value).Length)
         ' FlushFinalBlock must come before ms.ToArray. Until then the last padded block is
         ' still held by the transform.
         cs.FlushFinalBlock()
@@ -264,9 +265,9 @@ Friend Module modCrypto
         Dim TripleDES As New TripleDESCryptoServiceProvider
         TripleDES.Key = kbKey
         TripleDES.IV = ivIV
-        ' Zero padding is neither checked nor removed here. A wrong password returns garbled
-        ' text instead of failing, and the result keeps any trailing NUL characters added
-        ' during encryption.
+        ' Zero padding is not checked here. A wrong password returns garbled text instead of
+        ' failing, and the trailing NUL characters added during encryption are trimmed from the
+        ' result.
         TripleDES.Padding = PaddingMode.Zeros
 
         'Convert the string value into a byte array and decrypt it
@@ -278,7 +279,7 @@ Friend Module modCrypto
         cs.FlushFinalBlock()
 
         'Convert the byte array into the decrypted string
-        DecryptTripleDESFromBase64String = Encoding.ASCII.GetString(ms.ToArray)
+        DecryptTripleDESFromBase64String = Encoding.UTF8.GetString(ms.ToArray).TrimEnd(Chr(0))
 
         'Clean up the IO streams
         ms.Close()
@@ -327,7 +328,7 @@ Friend Module modCrypto
         Dim cs As CryptoStream
         ms.SetLength(0)
         cs = New CryptoStream(ms, DES.CreateEncryptor, CryptoStreamMode.Write)
-        cs.Write(Encoding.ASCII.GetBytes(Value), 0, Encoding.ASCII.GetBytes(Value).Length)
+        cs.Write(Encoding.UTF8.GetBytes(Value), 0, Encoding.UTF8.GetBytes(Value).Length)
         cs.FlushFinalBlock()
 
         'Convert the byte array into a Base64 string
@@ -353,7 +354,7 @@ Friend Module modCrypto
     'Convert the Base 64 string value into a byte array and decrypt it using DES, returning the decrypted string value.
     Friend Function DecryptDESFromBase64String(ByVal Value As String, ByVal Password As String) As String
         ' Same input rules as DecryptTripleDESFromBase64String. Trailing NULs from zero
-        ' padding remain in the result.
+        ' padding are trimmed from the result.
         Dim kbKey(7) As Byte, ivIV(7) As Byte
 
         'Generate the key and IV from a SHA512 hash
@@ -383,7 +384,7 @@ Friend Module modCrypto
         cs.FlushFinalBlock()
 
         'Convert the byte array into the decrypted string
-        DecryptDESFromBase64String = Encoding.ASCII.GetString(ms.ToArray)
+        DecryptDESFromBase64String = Encoding.UTF8.GetString(ms.ToArray).TrimEnd(Chr(0))
 
         'Clean up the IO streams
         ms.Close()
@@ -431,7 +432,7 @@ Friend Module modCrypto
         Dim cs As CryptoStream
         ms.SetLength(0)
         cs = New CryptoStream(ms, RC2.CreateEncryptor, CryptoStreamMode.Write)
-        cs.Write(Encoding.ASCII.GetBytes(Value), 0, Encoding.ASCII.GetBytes(Value).Length)
+        cs.Write(Encoding.UTF8.GetBytes(Value), 0, Encoding.UTF8.GetBytes(Value).Length)
         cs.FlushFinalBlock()
 
         'Convert the byte array into a Base64 string
@@ -457,7 +458,7 @@ Friend Module modCrypto
     'Convert the Base 64 string value into a byte array and decrypt it using RC2, returning the decrypted string value.
     Friend Function DecryptRC2FromBase64String(ByVal Value As String, ByVal Password As String) As String
         ' Must slice the hash exactly as EncryptRC2ToBase64String does. Trailing NULs from
-        ' zero padding remain in the result.
+        ' zero padding are trimmed from the result.
         Dim kbKey(15) As Byte, ivIV(7) As Byte
 
         'Generate the key and IV from a SHA512 hash
@@ -487,7 +488,7 @@ Friend Module modCrypto
         cs.FlushFinalBlock()
 
         'Convert the byte array into the decrypted string
-        DecryptRC2FromBase64String = Encoding.ASCII.GetString(ms.ToArray)
+        DecryptRC2FromBase64String = Encoding.UTF8.GetString(ms.ToArray).TrimEnd(Chr(0))
 
         'Clean up the IO streams
         ms.Close()
@@ -537,7 +538,7 @@ Friend Module modCrypto
         Dim cs As CryptoStream
         ms.SetLength(0)
         cs = New CryptoStream(ms, Rijndael.CreateEncryptor, CryptoStreamMode.Write)
-        cs.Write(Encoding.ASCII.GetBytes(Value), 0, Encoding.ASCII.GetBytes(Value).Length)
+        cs.Write(Encoding.UTF8.GetBytes(Value), 0, Encoding.UTF8.GetBytes(Value).Length)
         cs.FlushFinalBlock()
 
         'Convert the byte array into a Base64 string
@@ -593,7 +594,7 @@ Friend Module modCrypto
         cs.FlushFinalBlock()
 
         'Convert the byte array into the decrypted string
-        DecryptRijndaelFromBase64String = Encoding.ASCII.GetString(ms.ToArray)
+        DecryptRijndaelFromBase64String = Encoding.UTF8.GetString(ms.ToArray).TrimEnd(Chr(0))
 
         'Clean up the IO streams
         ms.Close()
