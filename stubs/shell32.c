@@ -3,9 +3,8 @@
  * on Linux. Built as libshell32.so beside PCSD2005.exe, where Mono looks for "shell32.dll".
  *
  * The program's art is missing, so every icon is a blank placeholder: a libgdiplus bitmap, which
- * Mono's Icon.FromHandle takes as an icon handle. The callers keep the handle in an Int32, so the
- * bitmap's struct is copied into a page mapped below 2^31. iIcon gives one index per kind of
- * item: folders one, each file extension its own.
+ * Mono's Icon.FromHandle takes as an icon handle. iIcon gives one index per kind of item: folders
+ * one, each file extension its own.
  */
 #define _GNU_SOURCE
 #include <ctype.h>
@@ -14,7 +13,6 @@
 #include <stdint.h>
 #include <string.h>
 #include <strings.h>
-#include <sys/mman.h>
 #include <sys/stat.h>
 
 #define SHGFI_ICON 0x100
@@ -22,15 +20,12 @@
 #define SHGFI_SMALLICON 0x1
 #define SHGFI_USEFILEATTRIBUTES 0x10
 #define PixelFormat32bppARGB 0x26200A
-#define LOW_PAGES ((void *)0x10000000)
-#define SLOT_SIZE 512
 #define SLOTS 2048
 #define KINDS 512
 
-struct shfileinfo { int32_t hIcon, iIcon, dwAttributes; char szDisplayName[260], szTypeName[80]; };
+struct shfileinfo { intptr_t hIcon; int32_t iIcon, dwAttributes; char szDisplayName[260], szTypeName[80]; };
 
 static pthread_mutex_t lock = PTHREAD_MUTEX_INITIALIZER;
-static unsigned char *low_slots;
 static void *bitmaps[SLOTS];
 static char kinds[KINDS][32];
 static int kind_count;
@@ -51,19 +46,11 @@ static int load_gdiplus(void)
 	return create_bitmap && set_pixel && dispose_image;
 }
 
-/* A blank square icon, its handle a slot below 2^31 holding a copy of the bitmap's struct. */
-static int32_t make_icon(int size)
+/* A blank square icon, its handle the bitmap itself. */
+static intptr_t make_icon(int size)
 {
 	if (!load_gdiplus())
 		return 0;
-	if (!low_slots) {
-		low_slots = mmap(LOW_PAGES, SLOT_SIZE * SLOTS, PROT_READ | PROT_WRITE,
-			MAP_PRIVATE | MAP_ANONYMOUS | MAP_FIXED_NOREPLACE, -1, 0);
-		if (low_slots == MAP_FAILED) {
-			low_slots = NULL;
-			return 0;
-		}
-	}
 	for (int i = 0; i < SLOTS; i++) {
 		if (bitmaps[i])
 			continue;
@@ -74,22 +61,19 @@ static int32_t make_icon(int size)
 			for (int x = 0; x < size; x++)
 				set_pixel(bitmap, x, y, 0xFFC0C0C0);
 		bitmaps[i] = bitmap;
-		memcpy(low_slots + i * SLOT_SIZE, bitmap, SLOT_SIZE);
-		return (int32_t)(intptr_t)(low_slots + i * SLOT_SIZE);
+		return (intptr_t)bitmap;
 	}
 	return 0;
 }
 
-void shell32_destroy_icon(int32_t hIcon)
+void shell32_destroy_icon(intptr_t hIcon)
 {
 	pthread_mutex_lock(&lock);
-	if (low_slots && hIcon) {
-		long i = ((unsigned char *)(intptr_t)hIcon - low_slots) / SLOT_SIZE;
-		if (i >= 0 && i < SLOTS && bitmaps[i]) {
+	for (int i = 0; hIcon && i < SLOTS; i++)
+		if (bitmaps[i] == (void *)hIcon) {
 			dispose_image(bitmaps[i]);
 			bitmaps[i] = NULL;
 		}
-	}
 	pthread_mutex_unlock(&lock);
 }
 
@@ -119,10 +103,10 @@ static int icon_index(const char *path, int use_attributes)
 	return kind_count++;
 }
 
-int SHGetFileInfo(const char *path, int attributes, struct shfileinfo *info, int size, int flags)
+intptr_t SHGetFileInfo(const char *path, int attributes, struct shfileinfo *info, int size, int flags)
 {
 	(void)attributes; (void)size;
-	int result = 1;
+	intptr_t result = 1;
 	pthread_mutex_lock(&lock);
 	info->iIcon = icon_index(path ? path : "", flags & SHGFI_USEFILEATTRIBUTES);
 	if (flags & SHGFI_SYSICONINDEX)

@@ -20,7 +20,7 @@
 #define MOD_WIN 8
 #define MAX_HOTKEYS 256
 
-void shell32_destroy_icon(int32_t hIcon);
+void shell32_destroy_icon(intptr_t hIcon);
 
 struct hotkey { int used; unsigned long hwnd; int id; unsigned mods, vk, xmods; KeyCode keycode; };
 
@@ -186,13 +186,13 @@ int PostMessage(void *hwnd, unsigned msg, void *wParam, void *lParam)
 }
 
 /* Mono's ListView takes no image list by message (LVM_SETIMAGELIST). */
-int SendMessage(void *hwnd, int msg, int wParam, int lParam)
+int SendMessage(void *hwnd, int msg, int wParam, intptr_t lParam)
 {
 	(void)hwnd; (void)msg; (void)wParam; (void)lParam;
 	return 0;
 }
 
-int DestroyIcon(int32_t hIcon)
+int DestroyIcon(intptr_t hIcon)
 {
 	shell32_destroy_icon(hIcon);
 	return 1;

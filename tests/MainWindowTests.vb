@@ -17,6 +17,8 @@ Public Class MainWindowTests
             Dim id As Integer = CInt(modRegistry.ReadUserRegValue(HotkeysKey, "Temp").Split("|"c)(3))
             Assert.InRange(id, &HC000, &HFFFF)
             Assert.False(KeysAreFree(6, Keys.T))
+            ' The shell gives a file and a folder icons of their own kinds.
+            Assert.NotEqual(editor.ImageIndex, form.lvwHotKeys.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "Temp").ImageIndex)
         Finally
             StopMain()
         End Try

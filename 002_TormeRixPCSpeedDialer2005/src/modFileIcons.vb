@@ -21,19 +21,19 @@ Module modFileIcons
         ByVal dwFileAttributes As Integer, _
         ByRef psfi As SHFILEINFO, _
         ByVal cbFileInfo As Integer, _
-        ByVal uFlags As Integer) As Integer
+        ByVal uFlags As Integer) As IntPtr
 
-    Private Declare Function DestroyIcon Lib "user32.dll" Alias "DestroyIcon" (ByVal hIcon As Int32) As Int32
+    Private Declare Function DestroyIcon Lib "user32.dll" Alias "DestroyIcon" (ByVal hIcon As IntPtr) As Int32
 
-    Private Declare Function SendMessage Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal wMsg As Int32, ByVal wParam As Int32, ByVal lParam As Int32) As Int32
+    Private Declare Function SendMessage Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal wMsg As Int32, ByVal wParam As Int32, ByVal lParam As IntPtr) As Int32
 
 
     ''' <summary>
     ''' The layout must match the native SHFILEINFO. The fixed string sizes 260 and 80 determine the
-    ''' size passed as cbFileInfo.
+    ''' size passed as cbFileInfo, and the handle takes the size of a pointer.
     ''' </summary>
     Private Structure SHFILEINFO
-        Public hIcon As Int32
+        Public hIcon As IntPtr
         Public iIcon As Int32
         Public dwAttributes As Int32
         <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=MAX_PATH), VBFixedString(260)> _
@@ -83,7 +83,7 @@ Module modFileIcons
         Dim lngResult As Integer = SHGetFileInfo(File, 0, shfi, cbFileInfo, uFlags)
         ' A zero handle means the lookup failed, and Nothing is returned. Clone copies the icon so
         ' the returned Icon stays valid after DestroyIcon frees the shell's handle.
-        If shfi.hIcon = 0 Then GetAssociatedFileIconAsIcon = Nothing Else GetAssociatedFileIconAsIcon = DirectCast(Drawing.Icon.FromHandle(New IntPtr(shfi.hIcon)).Clone, Drawing.Icon)
+        If shfi.hIcon = IntPtr.Zero Then GetAssociatedFileIconAsIcon = Nothing Else GetAssociatedFileIconAsIcon = DirectCast(Drawing.Icon.FromHandle(shfi.hIcon).Clone, Drawing.Icon)
         DestroyIcon(shfi.hIcon)
     End Function
 
@@ -106,7 +106,7 @@ Module modFileIcons
         Dim uFlags As SHGFI
         If LargeIcon = True Then uFlags = SHGFI.ICON Else uFlags = SHGFI.ICON Or SHGFI.SMALLICON
         Dim lngResult As Integer = SHGetFileInfo(File, 0, shfi, cbFileInfo, uFlags)
-        If shfi.hIcon = 0 Then GetAssociatedFolderIconAsIcon = Nothing Else GetAssociatedFolderIconAsIcon = DirectCast(Drawing.Icon.FromHandle(New IntPtr(shfi.hIcon)).Clone, Drawing.Icon)
+        If shfi.hIcon = IntPtr.Zero Then GetAssociatedFolderIconAsIcon = Nothing Else GetAssociatedFolderIconAsIcon = DirectCast(Drawing.Icon.FromHandle(shfi.hIcon).Clone, Drawing.Icon)
         DestroyIcon(shfi.hIcon)
     End Function
 
@@ -115,7 +115,7 @@ Module modFileIcons
     ''' the system drive serves only as a path that always exists.
     ''' </summary>
     Public Function SetListViewImageList(ByVal ListViewHandle As IntPtr, ByVal LargeIcon As Boolean) As Boolean
-        Dim imageHandle(1) As Integer
+        Dim imageHandle(1) As IntPtr
         Try
             Dim shfiComputer As SHFILEINFO = New SHFILEINFO
             Dim shgfiComputerIcon As SHGFI = New SHGFI
@@ -129,6 +129,8 @@ Module modFileIcons
                 imageHandle(1) = SHGetFileInfo(IO.Path.GetPathRoot(Environment.GetFolderPath(Environment.SpecialFolder.System)), 0, shfiComputer, Marshal.SizeOf(shfiComputer), SHGFI.SYSICONINDEX Or SHGFI.ICON Or SHGFI.SMALLICON)
                 SendMessage(ListViewHandle, LVM_SETIMAGELIST, 1, imageHandle(1))
             End If
+            ' SHGFI.ICON also made an icon handle, which the caller owns.
+            DestroyIcon(shfiComputer.hIcon)
             Return True
         Catch
             Return False
@@ -140,7 +142,7 @@ Module modFileIcons
     ''' view always receives the list as its normal list (wParam 0), whatever the icon size.
     ''' </summary>
     Public Function SetTreeViewImageList(ByVal TreeViewHandle As IntPtr, ByVal LargeIcon As Boolean) As Boolean
-        Dim imageHandle(1) As Integer
+        Dim imageHandle(1) As IntPtr
         Try
             Dim shfiComputer As SHFILEINFO = New SHFILEINFO
             Dim shgfiComputerIcon As SHGFI = New SHGFI
@@ -152,6 +154,7 @@ Module modFileIcons
                 imageHandle(0) = SHGetFileInfo(IO.Path.GetPathRoot(Environment.GetFolderPath(Environment.SpecialFolder.System)), 0, shfiComputer, Marshal.SizeOf(shfiComputer), SHGFI.SYSICONINDEX Or SHGFI.ICON Or SHGFI.SMALLICON)
                 SendMessage(TreeViewHandle, TVM_SETIMAGELIST, 0, imageHandle(0))
             End If
+            DestroyIcon(shfiComputer.hIcon)
             Return True
         Catch
             Return False
