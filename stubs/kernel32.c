@@ -3,7 +3,8 @@
  * Linux. Built as libkernel32.so beside PCSD2005.exe, where Mono looks for "kernel32".
  *
  * An atom table for this process: the same string gives the same atom in &HC000-&HFFFF, counted
- * per add; a delete drops one count and frees the atom at zero.
+ * per add; a delete drops one count and frees the atom at zero. As on Windows, a string of more
+ * than 255 characters gets no atom (0).
  */
 #include <pthread.h>
 #include <stdlib.h>
@@ -18,6 +19,8 @@ static pthread_mutex_t lock = PTHREAD_MUTEX_INITIALIZER;
 int GlobalAddAtom(const char *text)
 {
 	int result = 0, free_slot = -1;
+	if (strlen(text) > 255)
+		return 0;
 	pthread_mutex_lock(&lock);
 	for (int i = 0; i < ATOMS; i++) {
 		if (atoms[i].count && strcmp(atoms[i].text, text) == 0) {

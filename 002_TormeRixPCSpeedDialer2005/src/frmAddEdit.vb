@@ -71,6 +71,7 @@ Public Class frmAddEdit
         blend.Positions(0) = 0.0F
         blend.Positions(1) = 0.25F
         blend.Positions(2) = 1.0F
+        If Not linearGradient Is Nothing Then linearGradient.Dispose()
         ' The two empty colours are replaced by InterpolationColors on the next line.
         linearGradient = New LinearGradientBrush(picBanner.Bounds, New Color, New Color, LinearGradientMode.Vertical)
         linearGradient.InterpolationColors = blend
@@ -170,6 +171,11 @@ Public Class frmAddEdit
             txtApplication.Focus()
             Exit Sub
         End If
+        ' "|" separates the fields of the stored record, so no field may hold it.
+        If (txtName.Text & txtApplication.Text & txtParameters.Text).Contains("|") Then
+            MessageBox.Show(Me, "The name, target and parameters cannot contain the character '|'.", Application.ProductName & " - Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
         Dim hkID As Integer
         Dim lvwitem As ListViewItem
         Dim assocApp As String
@@ -177,16 +183,16 @@ Public Class frmAddEdit
         Select Case Me.action.ToLower
             Case "add"
                 ' check for duplicate entries
-                If Registry.CurrentUser.OpenSubKey(AppRegKey & "\Hotkeys").GetValue(txtName.Text, "") IsNot "" Then
+                If ReadUserRegValue(AppRegKey & "\Hotkeys", txtName.Text) <> "" Then
                     MessageBox.Show("A hotkey with the name '" & txtName.Text & "' already exists. Please choose another name.", Application.ProductName & " - Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If
                 ' register hotkey
                 Dim hotkey As String = txtName.Text & "|" & txtApplication.Text & "|" & txtParameters.Text & "|0|" & cboMKeys.SelectedValue.ToString & "|" & cboKey.SelectedValue.ToString & "|0"
-                ' The atom of the whole record string, with its id field still "0", becomes the
-                ' hotkey id, and the record is saved with that id. The atom is released again if
-                ' registration fails.
-                hkID = GlobalAddAtom(New StringBuilder(hotkey))
+                ' The atom of the record string, with its id field still "0" and cut to the 255
+                ' characters an atom holds, becomes the hotkey id, and the record is saved with that
+                ' id. The atom is released again if registration fails.
+                hkID = GlobalAddAtom(New StringBuilder(Microsoft.VisualBasic.Left(hotkey, 255)))
                 If Not RegisterHotKey(mainForm.Handle, hkID, Convert.ToInt32(cboMKeys.SelectedValue), Convert.ToInt32(cboKey.SelectedValue)) Then
                     MessageBox.Show(Me, "Your chosen hotkey could not be registered. Please try again.", Application.ProductName & " - Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     GlobalDeleteAtom(hkID)
@@ -231,7 +237,7 @@ Public Class frmAddEdit
             Case "edit"
                 ' check name
                 If txtName.Text <> Info(0) Then
-                    If Registry.CurrentUser.OpenSubKey(AppRegKey & "\Hotkeys").GetValue(txtName.Text, "") IsNot "" Then
+                    If ReadUserRegValue(AppRegKey & "\Hotkeys", txtName.Text) <> "" Then
                         MessageBox.Show("A hotkey with the name '" & txtName.Text & "' already exists. Please choose another name.", Application.ProductName & " - Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Exit Sub
                     End If

@@ -47,6 +47,7 @@ Public Class frmMain
         Dim MessageBoxRectangle As Rectangle = picBanner.Bounds
         ' The brush is rebuilt so the banner follows the new system colors. InterpolationColors
         ' replaces the two Nothing colors.
+        If Not linearGradient Is Nothing Then linearGradient.Dispose()
         linearGradient = New LinearGradientBrush(MessageBoxRectangle, Nothing, Nothing, LinearGradientMode.Vertical)
         linearGradient.InterpolationColors = blend
     End Sub
@@ -261,6 +262,7 @@ Public Class frmMain
                     Array.Clear(info, 0, info.Length)
                 Next
                 Array.Clear(valueNames, 0, valueNames.Length)
+                regKey.Close()
                 regKey = Nothing
             End If
         Catch ex As Exception
@@ -318,9 +320,10 @@ Public Class frmMain
 
             info = infoStr.Split(Convert.ToChar("|"))
 
-            ' The atom for the record text serves as the hotkey ID. Field 3 is overwritten with it
-            ' below, so WndProc, delete and unregister all find the hotkey by that stored ID.
-            HotkeyID = GlobalAddAtom(New StringBuilder(ReadUserRegValue(AppRegKey & "\Hotkeys", valueNames(x))))
+            ' The atom for the record text, cut to the 255 characters an atom holds, serves as the
+            ' hotkey ID. Field 3 is overwritten with it below, so WndProc, delete and unregister all
+            ' find the hotkey by that stored ID.
+            HotkeyID = GlobalAddAtom(New StringBuilder(Microsoft.VisualBasic.Left(ReadUserRegValue(AppRegKey & "\Hotkeys", valueNames(x)), 255)))
 
             RegisterHotKey(Me.Handle, HotkeyID, Convert.ToInt32(info(4)), Convert.ToInt32(info(5)))
 
@@ -373,6 +376,7 @@ Public Class frmMain
         Next
 
         Array.Clear(valueNames, 0, valueNames.Length)
+        regKey.Close()
         regKey = Nothing
     End Sub
 
@@ -392,6 +396,7 @@ Public Class frmMain
             Array.Clear(info, 0, info.Length)
         Next
         Array.Clear(valueNames, 0, valueNames.Length)
+        regKey.Close()
         regKey = Nothing
     End Sub
 
