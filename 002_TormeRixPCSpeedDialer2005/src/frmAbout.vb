@@ -60,6 +60,7 @@ Public Class frmAbout
 
         ' The two colours passed here are placeholders; setting InterpolationColors below replaces
         ' them with the three-stop blend.
+        If Not linearGradient Is Nothing Then linearGradient.Dispose()
         linearGradient = New LinearGradientBrush(bounds, _
                         New Color, New Color, _
                         LinearGradientMode.Vertical)

@@ -7,6 +7,7 @@ Partial Class frmOSD
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
+            If Not frmLinearGradient Is Nothing Then frmLinearGradient.Dispose()
         End If
         MyBase.Dispose(disposing)
     End Sub

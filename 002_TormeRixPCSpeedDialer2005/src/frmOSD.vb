@@ -86,6 +86,7 @@ Public Class frmOSD
 
             Me.Close()
         End If
+        OSDExe.Dispose()
     End Sub
 
     ''' <summary>
@@ -164,6 +165,7 @@ Public Class frmOSD
 
         fntSub = New Font(Me.Font, FontStyle.Bold Or FontStyle.Underline)
         e.Graphics.DrawString("PCSpeedDialer 2005 by TormeRix. Visit http://www.TormeRix.com to get your own copy!", fntSub, SystemBrushes.ActiveCaptionText, 5, intSpacing)
+        fntSub.Dispose()
     End Sub
 
     Private Sub picOSD_SystemColorsChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles picOSD.SystemColorsChanged
@@ -180,6 +182,7 @@ Public Class frmOSD
         blend = New ColorBlend
         blend.Colors = New Color() {frmColor1, frmColor2, frmColor1}
         blend.Positions = New Single() {0.0F, 0.25F, 1.0F}
+        If Not frmLinearGradient Is Nothing Then frmLinearGradient.Dispose()
         frmLinearGradient = New LinearGradientBrush(picOSD.Bounds, New Color, New Color, LinearGradientMode.Vertical)
         frmLinearGradient.InterpolationColors = blend
     End Sub

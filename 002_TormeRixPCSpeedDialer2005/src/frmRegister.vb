@@ -92,6 +92,7 @@ Public Class frmRegister
     blend.Positions(1) = 0.25F
     blend.Positions(2) = 1.0F
 
+    If Not linearGradient Is Nothing Then linearGradient.Dispose()
     linearGradient = New LinearGradientBrush(picBanner.Bounds, New Color(), New Color(), LinearGradientMode.Vertical)
     linearGradient.InterpolationColors = blend
   End Sub

@@ -129,6 +129,7 @@ Partial Public Class frmReminder
         blend.Positions(1) = 0.25
         blend.Positions(2) = 1
         ' make the LinearGradientBrush using the blend
+        If Not linearGradient Is Nothing Then linearGradient.Dispose()
         linearGradient = New Drawing2D.LinearGradientBrush(picBanner.Bounds, Nothing, Nothing, Drawing2D.LinearGradientMode.Vertical)
         linearGradient.InterpolationColors = blend
 
