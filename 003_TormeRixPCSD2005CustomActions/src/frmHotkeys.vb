@@ -46,6 +46,7 @@ Public Class frmHotkeys
 		blend.Positions(2) = 1
 
 		' The two blank colours are placeholders; InterpolationColors replaces them.
+		If Not linearGradient Is Nothing Then linearGradient.Dispose()
 		linearGradient = New LinearGradientBrush(picBanner.Bounds, New Color(), New Color(), LinearGradientMode.Vertical)
 
 		linearGradient.InterpolationColors = blend
@@ -180,14 +181,20 @@ Public Class frmHotkeys
 	''' <summary>
 	''' Depth-first search: a match in the current folder wins before any subfolder is searched, and
 	''' subfolders are tried in the order GetDirectories returns them. Returns Nothing when no
-	''' folder in the tree holds the file.
+	''' folder in the tree holds the file. A folder the user may not list counts as holding none.
 	''' </summary>
 	Private Function FindFile(ByVal root As DirectoryInfo, _
 	  ByVal fileName As String) As FileInfo
 
-		Dim files() As FileInfo = root.GetFiles(fileName)
+		Dim files() As FileInfo
 		Dim subDirs() As DirectoryInfo
 		Dim fileFound As FileInfo
+
+		Try
+			files = root.GetFiles(fileName)
+		Catch ex As UnauthorizedAccessException
+			Return Nothing
+		End Try
 
 		If files Is Nothing OrElse files.Length = 0 Then
 			' this directory has no file by this name,

@@ -46,6 +46,7 @@ Friend Module modRegistry
         Catch
             Return False
         Finally
+            If Not oReg Is Nothing Then oReg.Close()
             oReg = Nothing
             oReg2 = Nothing
         End Try
@@ -71,6 +72,7 @@ Friend Module modRegistry
         Catch
             Return ""
         Finally
+            If Not oReg Is Nothing Then oReg.Close()
             oReg = Nothing
             oReg2 = Nothing
         End Try
@@ -102,6 +104,7 @@ Friend Module modRegistry
             Return False
         Finally
             'Dispose registry items
+            If Not oReg Is Nothing Then oReg.Close()
             oReg = Nothing
             oReg2 = Nothing
         End Try
@@ -125,6 +128,7 @@ Friend Module modRegistry
         Catch
             Return ""
         Finally
+            If Not oReg Is Nothing Then oReg.Close()
             oReg = Nothing
             oReg2 = Nothing
         End Try
@@ -155,6 +159,7 @@ Friend Module modRegistry
         Catch
             Return False
         Finally
+            If Not oReg Is Nothing Then oReg.Close()
             oReg = Nothing
             oReg2 = Nothing
         End Try
@@ -177,6 +182,7 @@ Friend Module modRegistry
         Catch
             Return False
         Finally
+            If Not oReg Is Nothing Then oReg.Close()
             oReg = Nothing
             oReg2 = Nothing
         End Try
