@@ -66,10 +66,11 @@ Namespace TormeRix.ShellExtensions
 
 		''' <summary>
 		''' Dirty value is always set to false. (UCOMIPersistFile)
+		''' That is S_FALSE (1); S_OK (0) would mean changed.
 		''' </summary>
 		<EditorBrowsable(EditorBrowsableState.Never)> _
 		Private Function UCOMIPersistFile_IsDirty() As Integer Implements System.Runtime.InteropServices.UCOMIPersistFile.IsDirty
-			Return False
+			Return 1
 		End Function
 
 		''' <summary>
@@ -137,12 +138,13 @@ Namespace TormeRix.ShellExtensions
 				' The copy count is the path plus its terminator, capped at cchMax. For "C:\a.ico"
 				' (8 characters) and a cchMax of 260, 9 bytes are written.
 				iLocation = iLocation & Chr(0)
-				If iLocation.Length < cchMax Then
-					cchMax = iLocation.Length
+				' The ANSI buffer takes the path in the system's ANSI code page, where a character
+				' may need more than one byte, so the bytes are counted.
+				Dim ansiLocation() As Byte = System.Text.Encoding.Default.GetBytes(iLocation)
+				If ansiLocation.Length < cchMax Then
+					cchMax = ansiLocation.Length
 				End If
-				' The ANSI buffer gets one byte per character, and Encoding.ASCII writes
-				' characters outside ASCII as "?".
-				Marshal.Copy(System.Text.Encoding.ASCII.GetBytes(iLocation), 0, szIconFile, cchMax)
+				Marshal.Copy(ansiLocation, 0, szIconFile, cchMax)
 			Catch ex As Exception
 				' Any failure discards the subclass's flags and marks the result as per-instance,
 				' not a file name and not to be cached.
@@ -176,9 +178,8 @@ Namespace TormeRix.ShellExtensions
 			Try
 				rFlags = onGetIconLocation(iLocation, piIndex, uFlags)
 
-				' Only Nothing counts as missing here. An empty string is copied as a lone
-				' terminator.
-				If iLocation Is Nothing Then
+				' As in the ANSI version, no location tells the shell to call Extract instead.
+				If iLocation Is Nothing OrElse iLocation.Length = 0 Then
 					rFlags = rFlags Or IconHandlerReturnFlags.NotFilename
 					Return rFlags
 				End If
@@ -295,10 +296,11 @@ Namespace TormeRix.ShellExtensions
 
 		''' <summary>
 		''' Dirty value is always set to false. (UCOMIPersistFile)
+		''' That is S_FALSE (1); S_OK (0) would mean changed.
 		''' </summary>
 		<EditorBrowsable(EditorBrowsableState.Never)> _
 		Private Function UCOMIPersistFile_IsDirty() As Integer Implements System.Runtime.InteropServices.UCOMIPersistFile.IsDirty
-			Return False
+			Return 1
 		End Function
 
 		''' <summary>
