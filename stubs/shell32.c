@@ -6,7 +6,6 @@
  * Mono's Icon.FromHandle takes as an icon handle. iIcon gives one index per kind of item: folders
  * one, each file extension its own.
  */
-#define _GNU_SOURCE
 #include <ctype.h>
 #include <dlfcn.h>
 #include <pthread.h>
