@@ -4,7 +4,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 out="$PWD/out"
-for part in 001_TormeRixPCSD2005ShellExtension 002_TormeRixPCSpeedDialer2005 003_TormeRixPCSD2005CustomActions; do
+for part in TormeRixPCSD2005ShellExtension TormeRixPCSpeedDialer2005 TormeRixPCSD2005CustomActions; do
 	dotnet build -nologo -v q "-clp:ErrorsOnly;NoSummary" -o "$out" "$part"/src/*.vbproj
 done
 make -s -C stubs OUT="$out"
