@@ -6,7 +6,7 @@ Imports System.Drawing.Drawing2D
 Public Class frmAbout
 
     Sub New()
-        MyBase.new()
+        MyBase.New()
 
         InitializeComponent()
     End Sub

@@ -44,11 +44,11 @@ Public Class frmMain
         blend.Positions(2) = 1.0F
 
         'Fill the banner area with a linear gradient brush in ColorBlend.
-        Dim MessageBoxRectangle As Rectangle = picBanner.Bounds
+        Dim bannerRectangle As Rectangle = picBanner.Bounds
         ' The brush is rebuilt so the banner follows the new system colors. InterpolationColors
         ' replaces the two Nothing colors.
         If Not linearGradient Is Nothing Then linearGradient.Dispose()
-        linearGradient = New LinearGradientBrush(MessageBoxRectangle, Nothing, Nothing, LinearGradientMode.Vertical)
+        linearGradient = New LinearGradientBrush(bannerRectangle, Nothing, Nothing, LinearGradientMode.Vertical)
         linearGradient.InterpolationColors = blend
     End Sub
 #End Region
@@ -64,7 +64,7 @@ Public Class frmMain
         End If
     End Sub
 
-#Region "Mehtods Callable from Outside"
+#Region "Methods Callable from Outside"
     Sub Initialise()
 #Region "Misc. Settings"
         ' The icon is loaded from a file beside the executable. If the file is missing, Initialise
@@ -85,8 +85,8 @@ Public Class frmMain
         blend.Positions(2) = 1.0F
 
         'Fill the banner area with a linear gradient brush in ColorBlend.
-        Dim MessageBoxRectangle As Rectangle = picBanner.Bounds
-        linearGradient = New LinearGradientBrush(MessageBoxRectangle, Nothing, Nothing, LinearGradientMode.Vertical)
+        Dim bannerRectangle As Rectangle = picBanner.Bounds
+        linearGradient = New LinearGradientBrush(bannerRectangle, Nothing, Nothing, LinearGradientMode.Vertical)
         linearGradient.InterpolationColors = blend
 
         bannerFont = New Drawing.Font("Verdana", 16, FontStyle.Bold, GraphicsUnit.Point)
@@ -176,7 +176,7 @@ Public Class frmMain
             ExitApp(True)
             Exit Sub
         Else
-            StackMeth = StackFr.GetMethod.Name.ToString
+            StackMeth = StackFr.GetMethod.Name
 
             Select Case StackMeth
                 Case "Callback"
@@ -244,17 +244,13 @@ Public Class frmMain
 
                         Dim y As Integer
                         y = 0
-                        Dim setVal As String
                         While y < lvwHotKeys.Items.Count
                             If lvwHotKeys.Items(y).SubItems(0).Text = info(0) Then
-                                ' The sum is turned into text by the implicit conversion to
-                                ' String.
-                                setVal = (Convert.ToInt32(info(6)) + 1)
-                                lvwHotKeys.Items(y).SubItems(4).Text = setVal.ToString
+                                lvwHotKeys.Items(y).SubItems(4).Text = (Convert.ToInt32(info(6)) + 1).ToString
 
                                 Exit While
                             End If
-                            y = (y + 1)
+                            y = y + 1
                         End While
                         ' Only the first record whose ID matches is launched and counted.
                         Exit For
@@ -478,30 +474,18 @@ Public Class frmMain
 
                 Try
                     Dim regKey As String
-                    Dim value As String
 
                     regKey = AppRegKey & "\Settings\" & frm.Name
-                    value = "WindowState"
 
-                    WriteUserRegValue(regKey, value, Convert.ToInt32(frm.WindowState).ToString)
-
-                    Dim value1 As String
-                    Dim value2 As String
-                    Dim value3 As String
-                    Dim value4 As String
+                    WriteUserRegValue(regKey, "WindowState", Convert.ToInt32(frm.WindowState).ToString)
 
                     ' Size and position are saved only in the Normal state. A maximized or
                     ' minimized window does not overwrite the restored bounds.
                     If (frm.WindowState = FormWindowState.Normal) Then
-                        value1 = "Width"
-                        value2 = "Height"
-                        value3 = "Top"
-                        value4 = "Left"
-
-                        WriteUserRegValue(regKey, value1, frm.Width.ToString)
-                        WriteUserRegValue(regKey, value2, frm.Height.ToString)
-                        WriteUserRegValue(regKey, value3, frm.Top.ToString)
-                        WriteUserRegValue(regKey, value4, frm.Left.ToString)
+                        WriteUserRegValue(regKey, "Width", frm.Width.ToString)
+                        WriteUserRegValue(regKey, "Height", frm.Height.ToString)
+                        WriteUserRegValue(regKey, "Top", frm.Top.ToString)
+                        WriteUserRegValue(regKey, "Left", frm.Left.ToString)
                     End If
                 Catch ex As Exception
                 End Try
@@ -513,15 +497,13 @@ Public Class frmMain
                 Try
                     Dim colHead As ColumnHeader
                     Dim regKey As String
-                    Dim value As String
 
                     For Each colHead In lv.Columns
                         ' Columns are keyed by position, for example
                         ' Settings\lvwHotKeys\Columns\2\Width.
                         regKey = AppRegKey & "\Settings\" & lv.Name & "\Columns\" & colHead.Index
-                        value = "Width"
 
-                        WriteUserRegValue(regKey, value, colHead.Width.ToString)
+                        WriteUserRegValue(regKey, "Width", colHead.Width.ToString)
                     Next
                 Catch ex As Exception
                 End Try
@@ -622,7 +604,7 @@ Public Class frmMain
         If Environment.OSVersion.Platform = PlatformID.Win32NT AndAlso Environment.OSVersion.Version.Major > 4 Then
             ' Every 10 seconds (timer interval 10000) the working set is capped at 1024*1024*10 =
             ' 10,485,760 bytes. Windows NT 4 and below, and any other system, stop the timer instead.
-            Process.GetCurrentProcess.MaxWorkingSet = New System.IntPtr(CInt(1024 * 1024 * 10))
+            Process.GetCurrentProcess.MaxWorkingSet = New System.IntPtr(1024 * 1024 * 10)
         Else 'Windows 98, NT 4, Me or a system other than Windows
             timer.Stop()
         End If
