@@ -96,7 +96,7 @@ Public Class frmAddEdit
     End Sub
 
     Private Sub frmAddEdit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim msp As New ArrayList
+        Dim itemList As New ArrayList
         Dim item As ComboBoxItem
         Dim keyCode As Keys
         ' Values 1 to 7 cover every non-empty combination of three flag bits. The "F" format
@@ -105,12 +105,12 @@ Public Class frmAddEdit
             item = New ComboBoxItem
             item.ItemName = System.Enum.Format(GetType(HotkeyModifierFlags), c, "F")
             item.ItemValue = c
-            msp.Add(item)
+            itemList.Add(item)
         Next
-        cboMKeys.DataSource = msp
+        cboMKeys.DataSource = itemList
         cboMKeys.DisplayMember = "ItemName"
         cboMKeys.ValueMember = "ItemValue"
-        msp = New ArrayList
+        itemList = New ArrayList
         ' The Keys members A to Z, D0 to D9, NumPad0 to NumPad9 and F1 to F12 each have
         ' consecutive values, so each range can be stepped through. The stored value is the key
         ' code later passed to RegisterHotKey.
@@ -119,7 +119,7 @@ Public Class frmAddEdit
             item = New ComboBoxItem
             item.ItemName = keyCode.ToString
             item.ItemValue = Convert.ToInt32(keyCode)
-            msp.Add(item)
+            itemList.Add(item)
             item = Nothing
         Next
         For c As Integer = Keys.D0 To Keys.D9 ' Normal Keys
@@ -127,7 +127,7 @@ Public Class frmAddEdit
             item = New ComboBoxItem
             item.ItemName = keyCode.ToString
             item.ItemValue = Convert.ToInt32(keyCode)
-            msp.Add(item)
+            itemList.Add(item)
             item = Nothing
         Next
         For c As Integer = Keys.NumPad0 To Keys.NumPad9 ' Numpad Keys
@@ -135,7 +135,7 @@ Public Class frmAddEdit
             item = New ComboBoxItem
             item.ItemName = keyCode.ToString
             item.ItemValue = Convert.ToInt32(keyCode)
-            msp.Add(item)
+            itemList.Add(item)
             item = Nothing
         Next
         For c As Integer = Keys.F1 To Keys.F12 ' Function Keys
@@ -143,10 +143,10 @@ Public Class frmAddEdit
             item = New ComboBoxItem
             item.ItemName = keyCode.ToString
             item.ItemValue = Convert.ToInt32(keyCode)
-            msp.Add(item)
+            itemList.Add(item)
             item = Nothing
         Next
-        cboKey.DataSource = msp
+        cboKey.DataSource = itemList
         cboKey.DisplayMember = "ItemName"
         cboKey.ValueMember = "ItemValue"
         If Me.action.ToLower = "edit" Then
