@@ -68,7 +68,7 @@ Module modFileIcons
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
         Dim uFlags As SHGFI
         If LargeIcon = True Then uFlags = SHGFI.ICON Or SHGFI.USEFILEATTRIBUTES Or SHGFI.LARGEICON Else uFlags = SHGFI.ICON Or SHGFI.USEFILEATTRIBUTES Or SHGFI.SMALLICON
-        Dim lngResult As Integer = SHGetFileInfo(File, 0, shfi, cbFileInfo, uFlags)
+        SHGetFileInfo(File, 0, shfi, cbFileInfo, uFlags)
         ' SHGFI.ICON makes the shell create an icon handle that the caller owns. It is destroyed
         ' here even though only the index is used.
         DestroyIcon(shfi.hIcon)
@@ -80,7 +80,7 @@ Module modFileIcons
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
         Dim uFlags As SHGFI
         If LargeIcon = True Then uFlags = SHGFI.ICON Or SHGFI.USEFILEATTRIBUTES Or SHGFI.LARGEICON Else uFlags = SHGFI.ICON Or SHGFI.USEFILEATTRIBUTES Or SHGFI.SMALLICON
-        Dim lngResult As Integer = SHGetFileInfo(File, 0, shfi, cbFileInfo, uFlags)
+        SHGetFileInfo(File, 0, shfi, cbFileInfo, uFlags)
         ' A zero handle means the lookup failed, and Nothing is returned. Clone copies the icon so
         ' the returned Icon stays valid after DestroyIcon frees the shell's handle.
         If shfi.hIcon = IntPtr.Zero Then GetAssociatedFileIconAsIcon = Nothing Else GetAssociatedFileIconAsIcon = DirectCast(Drawing.Icon.FromHandle(shfi.hIcon).Clone, Drawing.Icon)
@@ -95,7 +95,7 @@ Module modFileIcons
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
         Dim uFlags As SHGFI
         If LargeIcon = True Then uFlags = SHGFI.ICON Else uFlags = SHGFI.ICON Or SHGFI.SMALLICON
-        Dim lngResult As Integer = SHGetFileInfo(File, 0, shfi, cbFileInfo, uFlags)
+        SHGetFileInfo(File, 0, shfi, cbFileInfo, uFlags)
         DestroyIcon(shfi.hIcon)
         Return shfi.iIcon
     End Function
@@ -105,7 +105,7 @@ Module modFileIcons
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
         Dim uFlags As SHGFI
         If LargeIcon = True Then uFlags = SHGFI.ICON Else uFlags = SHGFI.ICON Or SHGFI.SMALLICON
-        Dim lngResult As Integer = SHGetFileInfo(File, 0, shfi, cbFileInfo, uFlags)
+        SHGetFileInfo(File, 0, shfi, cbFileInfo, uFlags)
         If shfi.hIcon = IntPtr.Zero Then GetAssociatedFolderIconAsIcon = Nothing Else GetAssociatedFolderIconAsIcon = DirectCast(Drawing.Icon.FromHandle(shfi.hIcon).Clone, Drawing.Icon)
         DestroyIcon(shfi.hIcon)
     End Function
@@ -118,7 +118,6 @@ Module modFileIcons
         Dim imageHandle(1) As IntPtr
         Try
             Dim shfiComputer As SHFILEINFO = New SHFILEINFO
-            Dim shgfiComputerIcon As SHGFI = New SHGFI
 
             If LargeIcon Then
                 imageHandle(0) = SHGetFileInfo(IO.Path.GetPathRoot(Environment.GetFolderPath(Environment.SpecialFolder.System)), 0, shfiComputer, Marshal.SizeOf(shfiComputer), SHGFI.SYSICONINDEX Or SHGFI.ICON Or SHGFI.LARGEICON)
@@ -145,7 +144,6 @@ Module modFileIcons
         Dim imageHandle(1) As IntPtr
         Try
             Dim shfiComputer As SHFILEINFO = New SHFILEINFO
-            Dim shgfiComputerIcon As SHGFI = New SHGFI
 
             If LargeIcon Then
                 imageHandle(0) = SHGetFileInfo(IO.Path.GetPathRoot(Environment.GetFolderPath(Environment.SpecialFolder.System)), 0, shfiComputer, Marshal.SizeOf(shfiComputer), SHGFI.SYSICONINDEX Or SHGFI.ICON Or SHGFI.LARGEICON)
