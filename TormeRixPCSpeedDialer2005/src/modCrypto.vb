@@ -183,7 +183,7 @@ Module modCrypto
         ' FlushFinalBlock writes the padded last block. Reading the memory stream before this call
         ' would miss it.
         objStream.FlushFinalBlock()
-        Dim EncryptedRijndael As String = Convert.ToBase64String(objMemStream.ToArray)
+        Dim EncryptedTripleDES As String = Convert.ToBase64String(objMemStream.ToArray)
         objMemStream.Close()
         objStream.Clear()
         objMemStream = Nothing
@@ -194,7 +194,7 @@ Module modCrypto
         TDES.Clear()
         TDES = Nothing
         iLoop = Nothing
-        Return EncryptedRijndael
+        Return EncryptedTripleDES
 
     End Function
 
@@ -226,7 +226,7 @@ Module modCrypto
         Dim objStream As CryptoStream = New CryptoStream(objMemStream, TDES.CreateDecryptor(), CryptoStreamMode.Write)
         objStream.Write(Convert.FromBase64String(Value), 0, Convert.FromBase64String(Value).Length)
         objStream.FlushFinalBlock()
-        Dim DecryptedRijndael As String = Encoding.UTF8.GetString(objMemStream.ToArray).TrimEnd(Chr(0))
+        Dim DecryptedTripleDES As String = Encoding.UTF8.GetString(objMemStream.ToArray).TrimEnd(Chr(0))
         objMemStream.Close()
         objStream.Clear()
         objMemStream = Nothing
@@ -237,7 +237,7 @@ Module modCrypto
         TDES.Clear()
         TDES = Nothing
         iLoop = Nothing
-        Return DecryptedRijndael
+        Return DecryptedTripleDES
 
     End Function
 
@@ -257,16 +257,16 @@ Module modCrypto
         For iLoop = 8 To 15
             objIV(iLoop - 8) = TempKey(iLoop)
         Next
-        Dim TDES As DES = New DESCryptoServiceProvider
-        TDES.Key = objKey
-        TDES.IV = objIV
-        TDES.Padding = PaddingMode.Zeros
+        Dim DES As DES = New DESCryptoServiceProvider
+        DES.Key = objKey
+        DES.IV = objIV
+        DES.Padding = PaddingMode.Zeros
         Dim objMemStream As New IO.MemoryStream
         objMemStream.SetLength(0)
-        Dim objStream As CryptoStream = New CryptoStream(objMemStream, TDES.CreateEncryptor(), CryptoStreamMode.Write)
+        Dim objStream As CryptoStream = New CryptoStream(objMemStream, DES.CreateEncryptor(), CryptoStreamMode.Write)
         objStream.Write(Encoding.UTF8.GetBytes(Value), 0, Encoding.UTF8.GetBytes(Value).Length)
         objStream.FlushFinalBlock()
-        Dim EncryptedRijndael As String = Convert.ToBase64String(objMemStream.ToArray)
+        Dim EncryptedDES As String = Convert.ToBase64String(objMemStream.ToArray)
         objMemStream.Close()
         objStream.Clear()
         objMemStream = Nothing
@@ -274,10 +274,10 @@ Module modCrypto
         TempKey = Nothing
         objKey = Nothing
         objIV = Nothing
-        TDES.Clear()
-        TDES = Nothing
+        DES.Clear()
+        DES = Nothing
         iLoop = Nothing
-        Return EncryptedRijndael
+        Return EncryptedDES
 
     End Function
 
@@ -297,16 +297,16 @@ Module modCrypto
         For iLoop = 8 To 15
             objIV(iLoop - 8) = TempKey(iLoop)
         Next
-        Dim TDES As DES = New DESCryptoServiceProvider
-        TDES.Key = objKey
-        TDES.IV = objIV
-        TDES.Padding = PaddingMode.Zeros
+        Dim DES As DES = New DESCryptoServiceProvider
+        DES.Key = objKey
+        DES.IV = objIV
+        DES.Padding = PaddingMode.Zeros
         Dim objMemStream As New IO.MemoryStream
         objMemStream.SetLength(0)
-        Dim objStream As CryptoStream = New CryptoStream(objMemStream, TDES.CreateDecryptor(), CryptoStreamMode.Write)
+        Dim objStream As CryptoStream = New CryptoStream(objMemStream, DES.CreateDecryptor(), CryptoStreamMode.Write)
         objStream.Write(Convert.FromBase64String(Value), 0, Convert.FromBase64String(Value).Length)
         objStream.FlushFinalBlock()
-        Dim DecryptedRijndael As String = Encoding.UTF8.GetString(objMemStream.ToArray).TrimEnd(Chr(0))
+        Dim DecryptedDES As String = Encoding.UTF8.GetString(objMemStream.ToArray).TrimEnd(Chr(0))
         objMemStream.Close()
         objStream.Clear()
         objMemStream = Nothing
@@ -314,10 +314,10 @@ Module modCrypto
         TempKey = Nothing
         objKey = Nothing
         objIV = Nothing
-        TDES.Clear()
-        TDES = Nothing
+        DES.Clear()
+        DES = Nothing
         iLoop = Nothing
-        Return DecryptedRijndael
+        Return DecryptedDES
 
     End Function
 
@@ -346,7 +346,7 @@ Module modCrypto
         Dim objStream As CryptoStream = New CryptoStream(objMemStream, RC2.CreateEncryptor(), CryptoStreamMode.Write)
         objStream.Write(Encoding.UTF8.GetBytes(Value), 0, Encoding.UTF8.GetBytes(Value).Length)
         objStream.FlushFinalBlock()
-        Dim EncryptedRijndael As String = Convert.ToBase64String(objMemStream.ToArray)
+        Dim EncryptedRC2 As String = Convert.ToBase64String(objMemStream.ToArray)
         objMemStream.Close()
         objStream.Clear()
         objMemStream = Nothing
@@ -357,7 +357,7 @@ Module modCrypto
         RC2.Clear()
         RC2 = Nothing
         iLoop = Nothing
-        Return EncryptedRijndael
+        Return EncryptedRC2
 
     End Function
 
@@ -386,7 +386,7 @@ Module modCrypto
         Dim objStream As CryptoStream = New CryptoStream(objMemStream, RC2.CreateDecryptor(), CryptoStreamMode.Write)
         objStream.Write(Convert.FromBase64String(Value), 0, Convert.FromBase64String(Value).Length)
         objStream.FlushFinalBlock()
-        Dim DecryptedRijndael As String = Encoding.UTF8.GetString(objMemStream.ToArray).TrimEnd(Chr(0))
+        Dim DecryptedRC2 As String = Encoding.UTF8.GetString(objMemStream.ToArray).TrimEnd(Chr(0))
         objMemStream.Close()
         objStream.Clear()
         objMemStream = Nothing
@@ -397,7 +397,7 @@ Module modCrypto
         RC2.Clear()
         RC2 = Nothing
         iLoop = Nothing
-        Return DecryptedRijndael
+        Return DecryptedRC2
 
     End Function
 
