@@ -32,15 +32,13 @@ Friend Module modRegistry
     '***
     Friend Function WriteUserRegValue(ByVal sKey As String, ByVal sItem As String, ByVal sValue As String) As Boolean
         Dim oReg As Microsoft.Win32.RegistryKey
-        ' CurrentUser is a shared member, so the unassigned oReg2 only supplies the type.
-        Dim oReg2 As Microsoft.Win32.Registry
 
         ' CreateSubKey builds any missing parent keys, and the value is stored as a string.
         ' Any failure, such as access denied, returns False.
         Try
             'Create the key structure if it does not exist
             'Then set the item's value
-            oReg = oReg2.CurrentUser.CreateSubKey(sKey)
+            oReg = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(sKey)
             oReg.SetValue(sItem, sValue)
 
         Catch
@@ -48,7 +46,6 @@ Friend Module modRegistry
         Finally
             If Not oReg Is Nothing Then oReg.Close()
             oReg = Nothing
-            oReg2 = Nothing
         End Try
 
         Return True
@@ -59,7 +56,6 @@ Friend Module modRegistry
     '***
     Friend Function ReadUserRegValue(ByVal sKey As String, ByVal sItem As String) As String
         Dim oReg As Microsoft.Win32.RegistryKey
-        Dim oReg2 As Microsoft.Win32.Registry
         Dim sReturnValue As String
 
         ' A missing key makes OpenSubKey return Nothing, and the next call throws, so the
@@ -67,14 +63,13 @@ Friend Module modRegistry
         ' a missing key, a missing value and an empty value apart.
         Try
             'Open key to extract value
-            oReg = oReg2.CurrentUser.OpenSubKey(sKey)
+            oReg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(sKey)
             sReturnValue = Convert.ToString(oReg.GetValue(sItem))
         Catch
             Return ""
         Finally
             If Not oReg Is Nothing Then oReg.Close()
             oReg = Nothing
-            oReg2 = Nothing
         End Try
 
         'Return reg item value
@@ -91,13 +86,12 @@ Friend Module modRegistry
     '***
     Friend Function WriteSystemRegValue(ByVal sKey As String, ByVal sItem As String, ByVal sValue As String) As Boolean
         Dim oReg As Microsoft.Win32.RegistryKey
-        Dim oReg2 As Microsoft.Win32.Registry
 
         ' Same rules as WriteUserRegValue, applied to LocalMachine.
         Try
             'Create the key structure if it does not exist
             'Then set the item's value
-            oReg = oReg2.LocalMachine.CreateSubKey(sKey)
+            oReg = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(sKey)
             oReg.SetValue(sItem, sValue)
 
         Catch
@@ -106,7 +100,6 @@ Friend Module modRegistry
             'Dispose registry items
             If Not oReg Is Nothing Then oReg.Close()
             oReg = Nothing
-            oReg2 = Nothing
         End Try
 
         Return True
@@ -117,20 +110,18 @@ Friend Module modRegistry
     '***
     Friend Function ReadSystemRegValue(ByVal sKey As String, ByVal sItem As String) As String
         Dim oReg As Microsoft.Win32.RegistryKey
-        Dim oReg2 As Microsoft.Win32.Registry
         Dim sReturnValue As String
 
         'Open key to extract value
         Try
             ' Same empty-string rules as ReadUserRegValue.
-            oReg = oReg2.LocalMachine.OpenSubKey(sKey)
+            oReg = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(sKey)
             sReturnValue = Convert.ToString(oReg.GetValue(sItem))
         Catch
             Return ""
         Finally
             If Not oReg Is Nothing Then oReg.Close()
             oReg = Nothing
-            oReg2 = Nothing
         End Try
 
         'Return reg item value
@@ -147,13 +138,12 @@ Friend Module modRegistry
     '***
     Friend Function DeleteUserRegValue(ByVal sKey As String, ByVal sItem As String) As Boolean
         Dim oReg As Microsoft.Win32.RegistryKey
-        Dim oReg2 As Microsoft.Win32.Registry
 
         ' The key is opened writable. A missing key or a missing value both end in the catch
         ' and return False.
         Try
             'Delete the specific registry value
-            oReg = oReg2.CurrentUser.OpenSubKey(sKey, True)
+            oReg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(sKey, True)
             oReg.DeleteValue(sItem)
 
         Catch
@@ -161,7 +151,6 @@ Friend Module modRegistry
         Finally
             If Not oReg Is Nothing Then oReg.Close()
             oReg = Nothing
-            oReg2 = Nothing
         End Try
 
         Return True
@@ -172,19 +161,17 @@ Friend Module modRegistry
     '***
     Friend Function DeleteSystemRegValue(ByVal sKey As String, ByVal sItem As String) As Boolean
         Dim oReg As Microsoft.Win32.RegistryKey
-        Dim oReg2 As Microsoft.Win32.Registry
 
         ' A missing key or value returns False, as in DeleteUserRegValue.
         Try
             'Delete the specific registry value
-            oReg = oReg2.LocalMachine.OpenSubKey(sKey, True)
+            oReg = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(sKey, True)
             oReg.DeleteValue(sItem)
         Catch
             Return False
         Finally
             If Not oReg Is Nothing Then oReg.Close()
             oReg = Nothing
-            oReg2 = Nothing
         End Try
 
         Return True
@@ -194,18 +181,14 @@ Friend Module modRegistry
     'Deletes a key from within the registry for the current user
     '***
     Friend Function DeleteUserRegKey(ByVal sKey As String) As Boolean
-        Dim oReg2 As Microsoft.Win32.Registry
-
         ' DeleteSubKeyTree removes the key with all its subkeys and values. A key that does
         ' not exist throws, so this returns False when there was nothing to delete.
         Try
             'Delete the specific registry key
-            oReg2.CurrentUser.DeleteSubKeyTree(sKey)
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(sKey)
 
         Catch
             Return False
-        Finally
-            oReg2 = Nothing
         End Try
 
         Return True
@@ -215,16 +198,12 @@ Friend Module modRegistry
     'Deletes a key from within the registry for the local machine
     '***
     Friend Function DeleteSystemRegKey(ByVal sKey As String) As Boolean
-        Dim oReg2 As Microsoft.Win32.Registry
-
         ' Same behaviour as DeleteUserRegKey, under LocalMachine.
         Try
             'Delete the specific registry key
-            oReg2.LocalMachine.DeleteSubKeyTree(sKey)
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(sKey)
         Catch
             Return False
-        Finally
-            oReg2 = Nothing
         End Try
 
         Return True

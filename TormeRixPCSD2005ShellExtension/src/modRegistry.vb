@@ -60,7 +60,6 @@ Friend Module modRegistry
 	''' <returns>True if written OK, else False.</returns>
 	Friend Function WriteUserRegValue(ByVal sKey As String, ByVal sItem As String, ByVal sValue As String) As Boolean
 		Dim regKey As RegistryKey
-		Dim reg As Registry
 		Try
 			' CreateSubKey opens the key, or creates it along with any missing parents, so a
 			' write never depends on the key existing first.
@@ -75,7 +74,6 @@ Friend Module modRegistry
 			' wrote.
 			If Not regKey Is Nothing Then regKey.Close()
 			regKey = Nothing
-			reg = Nothing
 		End Try
 		Return True
 	End Function
@@ -85,7 +83,6 @@ Friend Module modRegistry
 	''' <returns>The requested value of Item from Key or "" on Error.</returns>
 	Friend Function ReadUserRegValue(ByVal sKey As String, ByVal sItem As String) As String
 		Dim regKey As RegistryKey
-		Dim reg As Registry
 		Dim strValue As String
 		Try
 			' A missing key gives Nothing here, so GetValue throws and the caller gets ""
@@ -99,7 +96,6 @@ Friend Module modRegistry
 		Finally
 			If Not regKey Is Nothing Then regKey.Close()
 			regKey = Nothing
-			reg = Nothing
 		End Try
 		' A missing item also ends as "", so callers cannot tell a missing value from an empty
 		' one.
@@ -109,7 +105,6 @@ Friend Module modRegistry
 
 	Friend Function WriteSystemRegValue(ByVal sKey As String, ByVal sItem As String, ByVal sValue As String) As Boolean
 		Dim regKey As RegistryKey
-		Dim reg As Registry
 		Try
 			' Writing under HKLM needs write access to that hive. Without it the call throws
 			' and False is returned.
@@ -120,13 +115,11 @@ Friend Module modRegistry
 		Finally
 			If Not regKey Is Nothing Then regKey.Close()
 			regKey = Nothing
-			reg = Nothing
 		End Try
 		Return True
 	End Function
 	Friend Function ReadSystemRegValue(ByVal sKey As String, ByVal sItem As String) As String
 		Dim regKey As RegistryKey
-		Dim reg As Registry
 		Dim strValue As String
 		Try
 			regKey = Registry.LocalMachine.OpenSubKey(sKey)
@@ -136,14 +129,12 @@ Friend Module modRegistry
 		Finally
 			If Not regKey Is Nothing Then regKey.Close()
 			regKey = Nothing
-			reg = Nothing
 		End Try
 		If strValue Is Nothing Then Return ""
 		Return strValue
 	End Function
 	Friend Function DeleteUserRegValue(ByVal sKey As String, ByVal sItem As String) As Boolean
 		Dim regKey As RegistryKey
-		Dim reg As Registry
 		Try
 			regKey = Registry.CurrentUser.OpenSubKey(sKey, True)
 			' DeleteValue throws when the item does not exist, so deleting an absent value
@@ -154,13 +145,11 @@ Friend Module modRegistry
 		Finally
 			If Not regKey Is Nothing Then regKey.Close()
 			regKey = Nothing
-			reg = Nothing
 		End Try
 		Return True
 	End Function
 	Friend Function DeleteSystemRegValue(ByVal sKey As String, ByVal sItem As String) As Boolean
 		Dim regKey As RegistryKey
-		Dim reg As Registry
 		Try
 			regKey = Registry.LocalMachine.OpenSubKey(sKey, True)
 			regKey.DeleteValue(sItem)
@@ -169,37 +158,29 @@ Friend Module modRegistry
 		Finally
 			If Not regKey Is Nothing Then regKey.Close()
 			regKey = Nothing
-			reg = Nothing
 		End Try
 		Return True
 	End Function
 	Friend Function DeleteUserRegKey(ByVal sKey As String) As Boolean
-		Dim reg As Registry
 		Try
 			' DeleteSubKey fails on a missing key or on a key that still has subkeys. Both
 			' cases return False.
 			Registry.CurrentUser.DeleteSubKey(sKey)
 		Catch
 			Return False
-		Finally
-			reg = Nothing
 		End Try
 		Return True
 	End Function
 	Friend Function DeleteSystemRegKey(ByVal sKey As String) As Boolean
-		Dim reg As Registry
 		Try
 			Registry.LocalMachine.DeleteSubKey(sKey)
 		Catch
 			Return False
-		Finally
-			reg = Nothing
 		End Try
 		Return True
 	End Function
 	Friend Function ReadClassesRootRegValue(ByVal sKey As String, ByVal sItem As String) As String
 		Dim regKey As RegistryKey
-		Dim reg As Registry
 		Dim strValue As String
 		Try
 			regKey = Registry.ClassesRoot.OpenSubKey(sKey)
@@ -209,7 +190,6 @@ Friend Module modRegistry
 		Finally
 			If Not regKey Is Nothing Then regKey.Close()
 			regKey = Nothing
-			reg = Nothing
 		End Try
 		If strValue Is Nothing Then Return ""
 		Return strValue
