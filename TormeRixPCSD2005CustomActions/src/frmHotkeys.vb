@@ -113,7 +113,7 @@ Public Class frmHotkeys
 		If Not excelPath Is Nothing AndAlso excelPath.Length <> 0 Then
 			' Each value is one pipe-separated line: display name, target, optional argument, then
 			' three numbers and a trailing 0. The value name repeats the display name.
-			modRegistry.WriteUserRegValue(modRegistry.AppRegKey.ToString & "\Hotkeys", "Microsoft Excel", "Microsoft Excel|" & excelPath.FullName & "||1228843|6|69|0")
+			modRegistry.WriteUserRegValue(modRegistry.AppRegKey & "\Hotkeys", "Microsoft Excel", "Microsoft Excel|" & excelPath.FullName & "||1228843|6|69|0")
 		End If
 
 		lblInfo.Text = "Looking for Microsoft Internet Explorer executable..."
@@ -121,10 +121,10 @@ Public Class frmHotkeys
 		Dim iePath As FileInfo = FindFile(root, "iexplore.exe")
 
 		If Not iePath Is Nothing AndAlso iePath.Length <> 0 Then
-			modRegistry.WriteUserRegValue(modRegistry.AppRegKey.ToString & "\Hotkeys", "Microsoft Internet Explorer", "Microsoft Internet Explorer|" & iePath.FullName & "||1228856|6|73|0")
+			modRegistry.WriteUserRegValue(modRegistry.AppRegKey & "\Hotkeys", "Microsoft Internet Explorer", "Microsoft Internet Explorer|" & iePath.FullName & "||1228856|6|73|0")
 			' For browser entries the site URL goes in the argument field. Entries for the default
 			' browser put the URL in the target field and leave the argument empty.
-			modRegistry.WriteUserRegValue(modRegistry.AppRegKey.ToString & "\Hotkeys", "TormeRix.com - Internet Explorer", "TormeRix.com - Internet Explorer|" & iePath.FullName & "|http://www.tormerix.com|1228848|3|73|0")
+			modRegistry.WriteUserRegValue(modRegistry.AppRegKey & "\Hotkeys", "TormeRix.com - Internet Explorer", "TormeRix.com - Internet Explorer|" & iePath.FullName & "|http://www.tormerix.com|1228848|3|73|0")
 		End If
 
 		lblInfo.Text = "Looking for Microsoft Outlook executable..."
@@ -133,7 +133,7 @@ Public Class frmHotkeys
 		Dim outlookPath As FileInfo = FindFile(root, "outlook.exe")
 
 		If Not outlookPath Is Nothing AndAlso outlookPath.Length <> 0 Then
-			modRegistry.WriteUserRegValue(modRegistry.AppRegKey.ToString & "\Hotkeys", "Microsoft Outlook", "Microsoft Outlook|" & outlookPath.FullName & "||1228857|6|79|0")
+			modRegistry.WriteUserRegValue(modRegistry.AppRegKey & "\Hotkeys", "Microsoft Outlook", "Microsoft Outlook|" & outlookPath.FullName & "||1228857|6|79|0")
 		End If
 
 		lblInfo.Text = "Looking for Microsoft Word executable..."
@@ -142,7 +142,7 @@ Public Class frmHotkeys
 		Dim wordPath As FileInfo = FindFile(root, "winword.exe")
 
 		If Not wordPath Is Nothing AndAlso wordPath.Length <> 0 Then
-			modRegistry.WriteUserRegValue(modRegistry.AppRegKey.ToString & "\Hotkeys", "Microsoft Word", "Microsoft Word|" & wordPath.FullName & "||1228836|6|87|0")
+			modRegistry.WriteUserRegValue(modRegistry.AppRegKey & "\Hotkeys", "Microsoft Word", "Microsoft Word|" & wordPath.FullName & "||1228836|6|87|0")
 		End If
 
 		lblInfo.Text = "Looking for Opera browser executable..."
@@ -151,8 +151,8 @@ Public Class frmHotkeys
 		Dim operaPath As FileInfo = FindFile(root, "opera.exe")
 
 		If Not operaPath Is Nothing AndAlso operaPath.Length <> 0 Then
-			modRegistry.WriteUserRegValue(modRegistry.AppRegKey.ToString & "\Hotkeys", "Opera", "Opera|" & operaPath.FullName & "||1228858|3|79|0")
-			modRegistry.WriteUserRegValue(modRegistry.AppRegKey.ToString & "\Hotkeys", "TormeRix.com - Opera", "TormeRix.com - Opera|" & operaPath.FullName & "|http://www.tormerix.com|1228859|5|79|0")
+			modRegistry.WriteUserRegValue(modRegistry.AppRegKey & "\Hotkeys", "Opera", "Opera|" & operaPath.FullName & "||1228858|3|79|0")
+			modRegistry.WriteUserRegValue(modRegistry.AppRegKey & "\Hotkeys", "TormeRix.com - Opera", "TormeRix.com - Opera|" & operaPath.FullName & "|http://www.tormerix.com|1228859|5|79|0")
 		End If
 
 		lblInfo.Text = "Looking for Windows Media Player executable..."
@@ -161,15 +161,15 @@ Public Class frmHotkeys
 		Dim wmplayerPath As FileInfo = FindFile(root, "wmplayer.exe")
 
 		If Not wmplayerPath Is Nothing AndAlso wmplayerPath.Length <> 0 Then
-			modRegistry.WriteUserRegValue(modRegistry.AppRegKey.ToString & "\Hotkeys", "Windows Media Player", "Windows Media Player|" & wmplayerPath.FullName & "||1228849|6|77|0")
+			modRegistry.WriteUserRegValue(modRegistry.AppRegKey & "\Hotkeys", "Windows Media Player", "Windows Media Player|" & wmplayerPath.FullName & "||1228849|6|77|0")
 		End If
 
-		modRegistry.WriteUserRegValue(modRegistry.AppRegKey.ToString & "\Hotkeys", "TormeRix.com - Default browser", "TormeRix.com - Default browser|http://www.tormerix.com||1228845|3|68|0")
-		modRegistry.WriteUserRegValue(modRegistry.AppRegKey.ToString & "\Hotkeys", "ThatJustSucks.com", "ThatJustSucks.com|http://www.thatjustsucks.com||1228841|6|84|0")
+		modRegistry.WriteUserRegValue(modRegistry.AppRegKey & "\Hotkeys", "TormeRix.com - Default browser", "TormeRix.com - Default browser|http://www.tormerix.com||1228845|3|68|0")
+		modRegistry.WriteUserRegValue(modRegistry.AppRegKey & "\Hotkeys", "ThatJustSucks.com", "ThatJustSucks.com|http://www.thatjustsucks.com||1228841|6|84|0")
 		' Root is the drive holding the program files folder, e.g. "C:\".
-		modRegistry.WriteUserRegValue(modRegistry.AppRegKey.ToString & "\Hotkeys", "Root Drive", "Root Drive|" & root.Root.FullName & "||1228905|6|82|0")
-		modRegistry.WriteUserRegValue(modRegistry.AppRegKey.ToString & "\Hotkeys", "Google.com", "Google.com|http://www.google.com||1228835|6|71|0")
-		modRegistry.WriteUserRegValue(modRegistry.AppRegKey.ToString & "\Hotkeys", "Yahoo.com", "Yahoo.com|http://www.yahoo.com||1228830|6|89|0")
+		modRegistry.WriteUserRegValue(modRegistry.AppRegKey & "\Hotkeys", "Root Drive", "Root Drive|" & root.Root.FullName & "||1228905|6|82|0")
+		modRegistry.WriteUserRegValue(modRegistry.AppRegKey & "\Hotkeys", "Google.com", "Google.com|http://www.google.com||1228835|6|71|0")
+		modRegistry.WriteUserRegValue(modRegistry.AppRegKey & "\Hotkeys", "Yahoo.com", "Yahoo.com|http://www.yahoo.com||1228830|6|89|0")
 
 		lblInfo.Text = "Example hotkeys have been added. This window will now close..."
 		Application.DoEvents()
